@@ -16,7 +16,7 @@ Public Class FrmSetAsLibrary
     ''' The position in this array is the category code saved by setAsLibrary, so reordering or
     ''' inserting entries changes the stored codes.
     ''' </summary>
-    Private aCategory() As String = {"No es Biblioteca", "Biblioteca Minetra", "Biblioteca Certificada", "Biblioteca Publica", "Biblioteca Privada"}
+    Friend Shared aCategory() As String = {"No es Biblioteca", "Biblioteca Minetra", "Biblioteca Certificada", "Biblioteca Publica", "Biblioteca Privada"}
 
     Private Sub btncancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btncancelar.Click
         Me.Dispose()

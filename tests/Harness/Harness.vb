@@ -1,0 +1,45 @@
+' Test harness: runs the program's own entry point with the given arguments and prints each window
+' and message box that it opens (with the rows of its lists), closing the modal ones so that a job
+' runs unattended. Usage: mono Harness.exe PROGRAM.exe [ARGS...]
+Module Harness
+
+    Private ReadOnly Seen As New Collections.Generic.HashSet(Of Form)
+
+    Sub Main(ByVal args As String())
+        Dim program = Reflection.Assembly.LoadFrom(args(0))
+        Console.OutputEncoding = New Text.UTF8Encoding(False)
+        Dim watcher As New Threading.Thread(AddressOf Watch) With {.IsBackground = True}
+        watcher.Start()
+        program.EntryPoint.Invoke(Nothing, New Object() {args.Skip(1).ToArray()})
+    End Sub
+
+    Private Sub Watch()
+        Do
+            Threading.Thread.Sleep(300)
+            Try
+                For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                    If f.IsHandleCreated AndAlso f.Visible AndAlso Seen.Add(f) Then f.BeginInvoke(New Action(Sub() Report(f)))
+                Next
+            Catch ex As InvalidOperationException
+                ' The list of open forms changed while it was read; it is read again.
+            End Try
+        Loop
+    End Sub
+
+    Private Sub Report(ByVal f As Form)
+        Dim text = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        If text IsNot Nothing Then
+            Console.WriteLine("[MSG] " & text.GetValue(f))
+        Else
+            Console.WriteLine("[FORM] " & f.GetType().Name & ": " & f.Text)
+            For Each list In f.Controls.OfType(Of ListView)()
+                For Each item As ListViewItem In list.Items
+                    Console.WriteLine("[LIST] " & list.Name & ": " & String.Join(" | ", item.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text)))
+                Next
+            Next
+        End If
+        Console.Out.Flush()
+        If f.Modal OrElse text IsNot Nothing Then f.Close()
+    End Sub
+
+End Module

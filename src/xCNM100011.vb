@@ -66,6 +66,7 @@ Public Class xCNM100011
         Using frm As New FrmSecurityAdm With {.LicenseCode = SelectedLicense.id}
             frm.ShowDialog(Me)
         End Using
+        LoadLicenses()
     End Sub
 
     Private Sub btnBiblioteca_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBiblioteca.Click

@@ -5,7 +5,6 @@ Public Class CLS_InternalBook_StructVerification
     ''' <summary>Uses PROCNASA.GLOBAL.CONFIG: CONN_STRING_PASS as source, ProjectCode as book code. Errors propagate.</summary>
     Public Sub ExecuteBookVerification()
         Dim config As Global.LORVAVEX.PROCNASA.BusinessLayer.CLS_Config99 = Global.LORVAVEX.PROCNASA.[GLOBAL].CONFIG
-        If config Is Nothing Then Throw New InvalidOperationException("La configuración no ha sido asignada.")
         Dim bookCode As Integer = CInt(config.ProjectCode)
         ModFunciones.insertTabPassBook(Lee(config.CONN_STRING_PASS, "dbTabPass"), "dbBookTabPass", bookCode)
         ModFunciones.insertTabPuessBook(Lee(config.CONN_STRING_PASS, "dbTabPuess"), "dbBookTabPuess", bookCode)

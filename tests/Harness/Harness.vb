@@ -8,23 +8,22 @@ Module Harness
     Sub Main(ByVal args As String())
         Dim program = Reflection.Assembly.LoadFrom(args(0))
         Console.OutputEncoding = New Text.UTF8Encoding(False)
-        Dim watcher As New Threading.Thread(AddressOf Watch) With {.IsBackground = True}
-        watcher.Start()
+        ' Each message that the program's thread handles passes the watcher, so a window is seen even
+        ' when it is shown only while that thread is busy, as the progress window is.
+        Application.AddMessageFilter(New Watcher())
         program.EntryPoint.Invoke(Nothing, New Object() {args.Skip(1).ToArray()})
     End Sub
 
-    Private Sub Watch()
-        Do
-            Threading.Thread.Sleep(300)
-            Try
-                For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                    If f.IsHandleCreated AndAlso f.Visible AndAlso Seen.Add(f) Then f.BeginInvoke(New Action(Sub() Report(f)))
-                Next
-            Catch ex As InvalidOperationException
-                ' The list of open forms changed while it was read; it is read again.
-            End Try
-        Loop
-    End Sub
+    Private Class Watcher
+        Implements IMessageFilter
+
+        Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+            For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                If f.IsHandleCreated AndAlso f.Visible AndAlso Seen.Add(f) Then f.BeginInvoke(New Action(Sub() Report(f)))
+            Next
+            Return False
+        End Function
+    End Class
 
     Private Sub Report(ByVal f As Form)
         Dim text = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)

@@ -387,9 +387,9 @@ Module Mod_FUNCIONES
 
         'Check System Verification
         Dim executaDbVerificationChkNet As New LORVAVEX.MINETRA.CoreFoundation.Chk_Net.BusinessLayer.CLS_Project()
-        ' The follow-up verification runs only when no table reported pending columns. A newly
-        ' created table yields no rows, so it does not block the check.
-        If dt Is Nothing OrElse dt.Rows.Count <= 0 Then executaDbVerificationChkNet.EbookDatabaseVerification(CurrentConnectionString)
+        ' The pending columns are added first. The follow-up verification runs only when none was
+        ' pending or all were added. A newly created table yields no rows, so it does not block it.
+        If dt Is Nothing OrElse dt.Rows.Count <= 0 OrElse ExecuteAlterTable(dt, CurrentConnectionString) Then executaDbVerificationChkNet.EbookDatabaseVerification(CurrentConnectionString)
 
     End Sub
 
@@ -420,9 +420,9 @@ Module Mod_FUNCIONES
 
         'Check System Verification
         Dim executaDbVerificationChkNet As New LORVAVEX.MINETRA.CoreFoundation.Chk_Net.BusinessLayer.CLS_Project()
-        ' As in the eBook routine, this check runs only when every table already has all of its
-        ' defined columns.
-        If dt Is Nothing OrElse dt.Rows.Count <= 0 Then executaDbVerificationChkNet.EstuderDatabaseVerification(CurrentConnectionString)
+        ' As in the eBook routine, this check runs only when every table has all of its defined
+        ' columns, once the pending ones are added.
+        If dt Is Nothing OrElse dt.Rows.Count <= 0 OrElse ExecuteAlterTable(dt, CurrentConnectionString) Then executaDbVerificationChkNet.EstuderDatabaseVerification(CurrentConnectionString)
 
     End Sub
 
@@ -642,6 +642,41 @@ Module Mod_FUNCIONES
         End Try
 
         Return retorno
+    End Function
+
+    ''' <summary>
+    ''' Adds the columns listed by AlterTable to their tables, each followed by its fill query when
+    ''' it has one. Returns False when one of them fails.
+    ''' </summary>
+    Private Function ExecuteAlterTable(ByVal dt As DataTable, ByVal CurrentConnectionString As String) As Boolean
+        Dim ret As Boolean = False
+        Dim cn As SqlConnection = Nothing
+        Dim cm As SqlCommand = Nothing
+        Try
+            cn = New SqlConnection(CurrentConnectionString)
+            cn.Open()
+            cm = New SqlCommand
+            cm.Connection = cn
+            cm.CommandType = CommandType.Text
+            For Each row As DataRow In dt.Rows
+                ' A column and its fill query go out apart, as SQL Server compiles a batch before
+                ' the column exists.
+                cm.CommandText = "ALTER TABLE [" & row("tabla") & "] ADD [" & row("campo") & "] " & row("tipo") & row("infextra")
+                cm.ExecuteNonQuery()
+                If row("llenar").ToString() <> String.Empty Then
+                    cm.CommandText = row("llenar").ToString()
+                    cm.ExecuteNonQuery()
+                End If
+            Next
+            ret = True
+        Catch ex As Exception
+            MessageBox.Show("ExecuteAlterTable : " & ex.Message)
+        Finally
+            If cn IsNot Nothing Then cn.Close()
+            If cm IsNot Nothing Then cm.Dispose()
+            If cn IsNot Nothing Then cn.Dispose()
+        End Try
+        Return ret
     End Function
 
     Private Function AlterTable(ByVal dt As DataTable) As DataTable

@@ -48,13 +48,14 @@ Public Class TableVerificationTests
     End Sub
 
     <Fact>
-    Public Sub AMissingColumnHoldsBackTheDataVerification()
+    Public Sub AMissingColumnIsAddedBeforeTheDataVerification()
         Using env As New TestEnv()
             Drive(AddressOf VerificaEstructuraEBook)
             env.Exec("EBOOK", "alter table dbDOC_CVE02 drop column DEFVALUE")
             env.Exec("EBOOK", "delete from dbDOC_GRL01")
             Assert.Empty(Drive(AddressOf VerificaEstructuraEBook))
-            Assert.Equal(0, env.Query("EBOOK", "select count(*) from dbDOC_GRL01").Rows(0)(0))
+            Assert.Equal(1, env.Exec("EBOOK", "update dbDOC_CVE02 set DEFVALUE = @p0", "0"))
+            Assert.Equal(1, env.Query("EBOOK", "select count(*) from dbDOC_GRL01").Rows(0)(0))
         End Using
     End Sub
 

@@ -151,6 +151,8 @@ Partial Class MyApplication
             oProject.VerifyProjectDatabases(LORVAVEX.PROCNASA.GLOBAL.CONFIG)
             namedPipeClientStream.Close()
         Catch ex As Exception
+            ' With no connected pipe to report it on, the error goes on to the startup handler, which shows it.
+            If namedPipeClientStream Is Nothing OrElse Not namedPipeClientStream.IsConnected Then Throw
             SendMessage(String.Format("[ERROR]:{0}", ex.Message))
         End Try
     End Sub

@@ -50,6 +50,9 @@ Public Class ProgramJobsTests
         End Using
         Using env As New TestEnv(mainServerDown:=True)
             Assert.StartsWith("[PROGRESS]0[ERROR]:", ListenToChkAuto(env))
+            ' A failure before the pipe is connected is shown as it is.
+            IO.File.Delete(IO.Path.Combine(env.Folder, "Lorvavex.xml"))
+            Assert.Contains("[MSG] MyApplication_Startup: No existe el archivo de configuración", env.RunProgram("[MSG]", "CHKAUTO"))
         End Using
     End Sub
 

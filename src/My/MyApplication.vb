@@ -22,7 +22,7 @@ Partial Class MyApplication
                         Case "TEST"
                             If LORVAVEX.PROCNASA.GLOBAL.CONFIG Is Nothing OrElse LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString.Trim() = "" Then
                                 LORVAVEX.PROCNASA.GLOBAL.CONFIG = New LORVAVEX.PROCNASA.BusinessLayer.CLS_Config99("Lorvavex", System.Environment.CurrentDirectory)
-                                With LORVAVEX.PROCNASA.GLOBAL.CONFIG_CORP
+                                With LORVAVEX.PROCNASA.GLOBAL.CONFIG
                                     .Read()
                                     .CONN_STRING_SIST = .EstuderConnectionString
                                     .CONN_STRING_PASS = .PassConnectionString

@@ -31,6 +31,9 @@ Module Harness
             Console.WriteLine("[MSG] " & text.GetValue(f))
         Else
             Console.WriteLine("[FORM] " & f.GetType().Name & ": " & f.Text)
+            ' The configuration that the program handed to the maker's libraries, which their screens read.
+            Dim config = Type.GetType("LORVAVEX.PROCNASA.GLOBAL, LorvavexLibraries").GetField("CONFIG").GetValue(Nothing)
+            If config IsNot Nothing Then Console.WriteLine("[CONFIG] " & config.CONN_STRING_MINETRA)
             For Each list In f.Controls.OfType(Of ListView)()
                 For Each item As ListViewItem In list.Items
                     Console.WriteLine("[LIST] " & list.Name & ": " & String.Join(" | ", item.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text)))

@@ -93,7 +93,9 @@ Public Class ProgramJobsTests
     <Fact>
     Public Sub TestOpensTheTestScreen()
         Using env As New TestEnv()
-            Assert.Contains("[FORM] Test", env.RunProgram(Nothing, "TEST"))
+            Dim output = env.RunProgram(Nothing, "TEST")
+            Assert.Contains("[FORM] Test", output)
+            Assert.Contains("[CONFIG] server=localhost," & env.Port & ";uid=sa;pwd=lorvavex;database=MINETRA", output)
         End Using
     End Sub
 

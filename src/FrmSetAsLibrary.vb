@@ -68,7 +68,7 @@ Public Class FrmSetAsLibrary
             End If
         Next
 
-        If UpdateLibraryInfo(gCONFIG, Me.projectId, sCategoryCode, Me.txtDescription.Text.Trim(), Me.txtPrice.Text.Trim(), licenseId, Me.txtLibName.Text.Trim(), Me.txtLibDesc.Text.Trim) Then
+        If UpdateLibraryInfo(gCONFIG, Me.projectId, sCategoryCode, Me.txtDescription.Text.Trim(), svalue, licenseId, Me.txtLibName.Text.Trim(), Me.txtLibDesc.Text.Trim) Then
             MessageBox.Show("Informacion grabada correctamente", "Aviso")
             Me.Dispose()
         End If

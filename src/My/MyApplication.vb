@@ -7,8 +7,8 @@ Partial Class MyApplication
         Try
             If e.CommandLine.Count > 0 Then
                 If Not String.IsNullOrEmpty(e.CommandLine(0)) Then
-                    Dim ciphText As String = e.CommandLine(0).Trim().ToUpper()
-                    Select Case ciphText
+                    Dim argument As String = e.CommandLine(0).Trim().ToUpper()
+                    Select Case argument
                         Case "VERIFYTABLES"
                             VerifyTables()
                             End
@@ -46,7 +46,7 @@ Partial Class MyApplication
                             End If
                             End
                     End Select
-                    UserLogin = ciphText
+                    UserLogin = argument
                 End If
             End If
         Catch ex As Exception

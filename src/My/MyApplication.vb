@@ -144,7 +144,7 @@ Partial Class MyApplication
                     .CLAVE_SISTEMA = "CHK_NET"
                 End With
             End If
-            namedPipeClientStream = New System.IO.Pipes.NamedPipeClientStream(Serve)
+            namedPipeClientStream = New System.IO.Pipes.NamedPipeClientStream(PipeName)
             Dim oProject As LORVAVEX.MINETRA.Chk_Net.BusinessLayer.CLS_Project = New LORVAVEX.MINETRA.Chk_Net.BusinessLayer.CLS_Project()
             namedPipeClientStream.Connect()
             oProject.namedPipeClientStream = namedPipeClientStream
@@ -164,7 +164,7 @@ Partial Class MyApplication
         namedPipeClientStream.Write(ByteArray, 0, ByteArray.Length)
     End Sub
     Dim namedPipeClientStream As System.IO.Pipes.NamedPipeClientStream
-    Private Const Serve As String = "ConnectionServer"
+    Private Const PipeName As String = "ConnectionServer"
     Private Sub ExecuteProductFormWithPermissions(ByVal Administrator As Boolean)
         Try
             If LORVAVEX.PROCNASA.GLOBAL.CONFIG Is Nothing OrElse LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString.Trim() = "" Then

@@ -18,16 +18,16 @@ Namespace BusinessLayer
         Public Sub VerifyProjectDatabases(ByVal config As PROCNASA.BusinessLayer.CLS_Config99)
             ' The module's routines read the program's gCONFIG.
             [GLOBAL].gCONFIG = config
-            ProgressPerce("Verificando base de datos eBook", 0)
+            ReportProgress("Verificando base de datos eBook", 0)
             VerificaEstructuraEBook()
-            ProgressPerce("Verificando base de datos Estuder", 33)
+            ReportProgress("Verificando base de datos Estuder", 33)
             VerificaEstructuraEstuder()
-            ProgressPerce("Generando libros internos", 66)
+            ReportProgress("Generando libros internos", 66)
             genInternalBooks()
-            ProgressPerce("Verificación terminada", 100)
+            ReportProgress("Verificación terminada", 100)
         End Sub
 
-        Private Sub ProgressPerce(ByVal paso As String, ByVal porcentaje As Integer)
+        Private Sub ReportProgress(ByVal paso As String, ByVal porcentaje As Integer)
             ProgressTable.Rows.Add(paso, porcentaje)
             If namedPipeClientStream IsNot Nothing Then
                 Dim ByteArray As Byte() = System.Text.Encoding.ASCII.GetBytes("[PROGRESS]" + porcentaje.ToString())

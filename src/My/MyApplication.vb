@@ -156,7 +156,7 @@ Partial Class MyApplication
             SendMessage(String.Format("[ERROR]:{0}", ex.Message))
         End Try
     End Sub
-    Private Sub ProgressPerce(ByVal porcentaje As Integer)
+    Private Sub ReportProgress(ByVal porcentaje As Integer)
         SendMessage("[PROGRESS]" + porcentaje.ToString())
     End Sub
     Private Sub SendMessage(ByVal Message As String)

@@ -11,7 +11,7 @@ Public Class CLS_CapaDeDatos
     Private ConfigPath_ As String
     Private Conn As SqlConnection
     Private DataAdapter_ As SqlDataAdapter
-    Private Sqlcommand As SqlCommandBuilder
+    Private CommandBuilder As SqlCommandBuilder
     Private Command_ As SqlCommand = New SqlCommand()
 
     Public ReadOnly Property Connection() As SqlConnection
@@ -110,11 +110,11 @@ Public Class CLS_CapaDeDatos
             ' SqlCommandBuilder reads the schema of Query through the connection. Update and
             ' delete commands need a single-table query that returns a key column, or the Get
             ' calls throw.
-            Sqlcommand = New SqlCommandBuilder(DataAdapter_)
+            CommandBuilder = New SqlCommandBuilder(DataAdapter_)
 
-            DataAdapter_.UpdateCommand = Sqlcommand.GetUpdateCommand
-            DataAdapter_.InsertCommand = Sqlcommand.GetInsertCommand
-            DataAdapter_.DeleteCommand = Sqlcommand.GetDeleteCommand
+            DataAdapter_.UpdateCommand = CommandBuilder.GetUpdateCommand
+            DataAdapter_.InsertCommand = CommandBuilder.GetInsertCommand
+            DataAdapter_.DeleteCommand = CommandBuilder.GetDeleteCommand
 
             CapaDeDatosOK_ = True
 
@@ -167,11 +167,11 @@ Public Class CLS_CapaDeDatos
                 ' When neither server answers, DataAdapter_ keeps whatever a previous call left.
                 If CapaDeDatosOK_ = True Then
                     DataAdapter_ = New SqlDataAdapter(Query, Local_Conn)
-                    Sqlcommand = New SqlCommandBuilder(DataAdapter_)
+                    CommandBuilder = New SqlCommandBuilder(DataAdapter_)
 
-                    DataAdapter_.UpdateCommand = Sqlcommand.GetUpdateCommand
-                    DataAdapter_.InsertCommand = Sqlcommand.GetInsertCommand
-                    DataAdapter_.DeleteCommand = Sqlcommand.GetDeleteCommand
+                    DataAdapter_.UpdateCommand = CommandBuilder.GetUpdateCommand
+                    DataAdapter_.InsertCommand = CommandBuilder.GetInsertCommand
+                    DataAdapter_.DeleteCommand = CommandBuilder.GetDeleteCommand
                 End If
             Else
                 CapaDeDatosOK_ = False

@@ -450,13 +450,13 @@ Module Mod_FUNCIONES
 
     Private Sub CreateTable(ByVal dt As DataTable, ByVal CurrentConnectionString As String)
         Dim sql As String
-        Dim manyPrimaryKeys As String
+        Dim primaryKeyConstraint As String
         Dim row As DataRow
         Dim cn As SqlConnection = Nothing
         Dim cm As SqlCommand = Nothing
 
         Try
-            manyPrimaryKeys = ""
+            primaryKeyConstraint = ""
             sql = "CREATE TABLE dbo.[" & dt.TableName & "] ("
             For Each row In dt.Rows
                 sql &= "[" & row("campo") & "] "
@@ -467,11 +467,11 @@ Module Mod_FUNCIONES
                 If row("IDENTITY") Then
                     ' Only the last identity column becomes the primary key. When a key exists, it
                     ' takes the place the trailing comma left open.
-                    manyPrimaryKeys = "CONSTRAINT [PK_" & dt.TableName & "] PRIMARY KEY CLUSTERED ([" & row("campo") & "] Asc) " & "WITH (IGNORE_DUP_KEY = OFF) ON [PRIMARY]"
+                    primaryKeyConstraint = "CONSTRAINT [PK_" & dt.TableName & "] PRIMARY KEY CLUSTERED ([" & row("campo") & "] Asc) " & "WITH (IGNORE_DUP_KEY = OFF) ON [PRIMARY]"
                 End If
             Next
-            If manyPrimaryKeys.Trim() <> String.Empty Then
-                sql += manyPrimaryKeys & ") ON [PRIMARY]"
+            If primaryKeyConstraint.Trim() <> String.Empty Then
+                sql += primaryKeyConstraint & ") ON [PRIMARY]"
             Else
                 ' When there is no key, the trailing comma is cut. For example "[a] int NOT NULL,"
                 ' becomes "[a] int NOT NULL)".

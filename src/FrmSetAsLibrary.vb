@@ -23,7 +23,7 @@ Public Class FrmSetAsLibrary
     End Sub
     ' le esapara una accion a un boton cuando se preciona la tecla escape mediante el formulario
 
-    Private Sub FrmConfiguraciones_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub FrmSetAsLibrary_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' This fires from any control because KeyPreview is True.
         If (e.KeyCode = Keys.Escape) Then
             Me.Dispose()

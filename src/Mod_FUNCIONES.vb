@@ -558,11 +558,10 @@ Module Mod_FUNCIONES
         Dim dtrow2 As DataRow
 
         Dim dataRows As DataRow()
-        Dim dtAgregados, dtPVA As DataTable, dRTemp As DataTable
+        Dim dtAgregados As DataTable, dRTemp As DataTable
 
         Try
 
-            dtPVA = dt
             dRTemp = New DataTable()
             ' Clone copies the schema without rows, so the result has the same columns as the
             ' definition.
@@ -573,7 +572,7 @@ Module Mod_FUNCIONES
             cn.Open()
             ' The filter "1 > 2" is always false, so the query returns no rows and FillSchema
             ' reads only the column list of the live table.
-            cm = New SqlCommand("select * from [" & dtPVA.TableName.Replace("]", "]]") & "] where 1 > 2", cn)
+            cm = New SqlCommand("select * from [" & dt.TableName.Replace("]", "]]") & "] where 1 > 2", cn)
             da = New SqlDataAdapter(cm)
 
             da.FillSchema(dRTemp, SchemaType.Mapped)
@@ -581,14 +580,14 @@ Module Mod_FUNCIONES
                 ' DataTable.Select compares strings case-insensitively by default, so a defined
                 ' "Campo" matches a database column "CAMPO". Only the first matching definition
                 ' row is cleared, so duplicate definitions of one column still count as new.
-                dataRows = dtPVA.Select("campo='" & dc.ColumnName.Replace("'", "''") & "'")
+                dataRows = dt.Select("campo='" & dc.ColumnName.Replace("'", "''") & "'")
                 If (dataRows.Length > 0) Then
                     dataRows(0)("nuevo") = False
                 End If
             Next
 
             dtAgregados.Clear()
-            For Each dtrow2 In dtPVA.Rows
+            For Each dtrow2 In dt.Rows
                 ' The input table's "nuevo" flag is changed in place above. A definition row is
                 ' reported only if it came in True and no database column matched it, so callers
                 ' must supply new columns with "nuevo" set to True.
